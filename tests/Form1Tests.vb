@@ -12,17 +12,21 @@ Public Class Form1Tests
         Dim fehler As Exception = Nothing
         Dim thread As New Threading.Thread(
             Sub()
-                Dim f As New Form1()
-                AddHandler f.Shown, Sub() f.BeginInvoke(
-                    Sub()
-                        Try
-                            schritte(f)
-                        Catch ex As Exception
-                            fehler = ex
-                        End Try
-                        If Not f.IsDisposed Then f.Close()
-                    End Sub)
-                Application.Run(f)
+                Try
+                    Dim f As New Form1()
+                    AddHandler f.Shown, Sub() f.BeginInvoke(
+                        Sub()
+                            Try
+                                schritte(f)
+                            Catch ex As Exception
+                                fehler = ex
+                            End Try
+                            If Not f.IsDisposed Then f.Close()
+                        End Sub)
+                    Application.Run(f)
+                Catch ex As Exception
+                    fehler = ex
+                End Try
             End Sub)
         thread.SetApartmentState(Threading.ApartmentState.STA)
         thread.Start()
