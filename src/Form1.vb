@@ -144,27 +144,34 @@ Public Class Form1
                     Lauschdatei = ton(1)
                     tonAusgabe()
                     LblTxt.Text = Modul(1) & üModusC
+                    Timer1.Enabled = True
                 Case Keys.K, Keys.S 'Gelb
                     e.SuppressKeyPress = True
                     Lauschdatei = ton(2)
                     tonAusgabe()
                     LblTxt.Text = Modul(2) & üModusC
+                    Timer1.Enabled = True
                 Case Keys.D, Keys.L 'Grün
                     e.SuppressKeyPress = True
                     Lauschdatei = ton(3)
                     tonAusgabe()
                     LblTxt.Text = Modul(3) & üModusC
+                    Timer1.Enabled = True
                 Case Keys.F, Keys.Oemtilde  'Blau (°), Kodierung wegen {} falsch
                     e.SuppressKeyPress = True
                     Lauschdatei = ton(4)
                     tonAusgabe()
                     LblTxt.Text = Modul(4) & üModusC
+                    Timer1.Enabled = True
                 Case Else   'Deaktivieren anderer Keys
                     e.SuppressKeyPress = True
             End Select
         End If
 
         If Spielen = 1 Then
+            ' Colour keys count only in the repeat phase, not while the sequence plays or after the
+            ' game is won or lost.
+            If e.KeyCode <> Keys.Escape And CmdVerlassen.Text <> "Bitte nachspielen" Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Escape    'vorzeitiges Verlassen des Spiels
                     CmdVerlassen.PerformClick()
@@ -212,8 +219,8 @@ Public Class Form1
                         Exit Sub
                     End If
             End Select
-            ' Reached by every key other than Escape that does not match the next digit, including
-            ' keys with no colour.
+            ' In the repeat phase, reached by every key other than Escape that does not match the
+            ' next digit, including keys with no colour.
             e.SuppressKeyPress = True
             Timer1.Enabled = False
             CmdVerlassen.Text = "Abbrechen"
@@ -316,14 +323,15 @@ Public Class Form1
 
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        ' In practice mode the first tick clears the lit speaker and stops the timer.
+        ' In practice mode the tick clears the lit speaker and stops the timer; a colour key starts
+        ' it again.
         If Üben = 1 Then  'Übungsmodus, Lautsprecher angeklickt, alle deaktivieren
             LblTxt.Text = ":          :" & üModusC
             LblTxt.Focus()
             Timer1.Enabled = False
         End If
         ' The button text doubles as the flag for the repeat phase. Changing this text or the one
-        ' set below stops the tick from recognising that phase.
+        ' set below stops the tick and LblTxt_KeyDown from recognising that phase.
         If CmdVerlassen.Text = "Bitte nachspielen" Then
             LblTxt.Text = Modul(0) & SModusC
             LblTxt.Focus()

@@ -120,11 +120,13 @@ Public Class Form1Tests
                 Dim folge As List(Of Keys) = Vorspielen(f)
                 Assert.Equal(3, folge.Count)
                 folge.ForEach(Sub(k) Taste(f, k))
+                Taste(f, Keys.A)
                 Assert.Equal(":%%%%%%%%%%:  Gewonnen", f.LblTxt.Text)
                 f.CmdVerlassen.PerformClick()
                 f.CmdSpielen.PerformClick()
                 folge = Vorspielen(f)
                 Taste(f, Tasten.First(Function(k) k <> folge(0)))
+                folge.Skip(1).ToList().ForEach(Sub(k) Taste(f, k))
                 Assert.Equal("::::::::::::  Leider verloren", f.LblTxt.Text)
             End Sub)
     End Sub
