@@ -326,7 +326,7 @@ Public Class Form1
         ' In practice mode the tick clears the lit speaker and stops the timer; a colour key starts
         ' it again.
         If Üben = 1 Then  'Übungsmodus, Lautsprecher angeklickt, alle deaktivieren
-            LblTxt.Text = ":          :" & üModusC
+            LblTxt.Text = Modul(0) & üModusC
             LblTxt.Focus()
             Timer1.Enabled = False
         End If
