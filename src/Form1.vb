@@ -238,7 +238,7 @@ Public Class Form1
         Modul(2) = ":   %      :"
         Modul(3) = ":      %   :"
         Modul(4) = ":         %:"
-        pp = Application.StartupPath.ToString
+        pp = Application.StartupPath
         If pp = "C:\VS19\sensory\bin\x64\Debug" Then pp = "c:\sensory"
         ' File names below are appended directly to pp, so it must end with a backslash.
         If Not pp.EndsWith("\") Then pp &= "\"
